@@ -7,11 +7,12 @@ Imports System.IO
 Public Class Line
     Implements IDisposable
 
+    Dim folder As String
     Dim socat As Process
     Dim board As Process
 
     Public Sub New(ByVal withBoard As Boolean)
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(folder)
         Environment.CurrentDirectory = folder
         socat = Start("socat", "pty,raw,echo=0,link=COM21 pty,raw,echo=0,link=BOARD")
@@ -47,5 +48,6 @@ Public Class Line
         For Each p As Process In {board, socat}
             If p IsNot Nothing AndAlso Not p.HasExited Then p.Kill()
         Next
+        Directory.Delete(folder, True)
     End Sub
 End Class
