@@ -220,10 +220,11 @@ Public Class Form1
         Try
             SerialPort1.Read(Buff, 0, Count)
             For i As Integer = 0 To Buff.Length - 1 Step 1
-                ' DataReceived runs off the UI thread. Invoke hands each byte to RxData on the UI
-                ' thread, where the timers and click handlers also run, so the parser state is
-                ' used from one thread.
-                Invoke(d, Buff(i))
+                ' DataReceived runs off the UI thread. BeginInvoke queues each byte, in order, for
+                ' RxData on the UI thread, where the timers and click handlers also run, so the
+                ' parser state is used from one thread. It does not wait for the UI thread, which
+                ' may be closing the port and waiting for this handler to end.
+                BeginInvoke(d, Buff(i))
             Next
         Catch ex As Exception
 

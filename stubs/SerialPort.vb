@@ -3,7 +3,8 @@
 ' Mono's SerialPort cannot open a pseudo-terminal here ("Inappropriate ioctl for device") and on
 ' Linux it never raises DataReceived. This one opens PortName as a file, relative to the working
 ' folder, so a link named COM21 made there by socat reaches the line. A background reader keeps
-' what arrives and raises DataReceived; BytesToRead and Read hand it out. BaudRate, Parity and
+' what arrives and raises DataReceived; BytesToRead and Read hand it out. As with the framework's
+' port, the event runs under the port's lock and Close waits for that lock. BaudRate, Parity and
 ' RtsEnable are kept only: a raw pseudo-terminal has no line settings.
 Imports System.ComponentModel
 Imports System.IO
@@ -44,15 +45,17 @@ Namespace Global.System.IO.Ports
         End Sub
 
         Public Sub Close()
-            If IsOpen Then
-                rStream.Dispose()
-                wStream.Dispose()
-                rStream = Nothing
-                wStream = Nothing
-                SyncLock rxBuff
-                    rxBuff.Clear()
-                End SyncLock
-            End If
+            SyncLock Me
+                If IsOpen Then
+                    rStream.Dispose()
+                    wStream.Dispose()
+                    rStream = Nothing
+                    wStream = Nothing
+                    SyncLock rxBuff
+                        rxBuff.Clear()
+                    End SyncLock
+                End If
+            End SyncLock
         End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -97,7 +100,9 @@ Namespace Global.System.IO.Ports
                             rxBuff.Add(buff(i))
                         Next
                     End SyncLock
-                    RaiseEvent DataReceived(Me, Nothing)
+                    SyncLock Me
+                        RaiseEvent DataReceived(Me, Nothing)
+                    End SyncLock
                 Loop
             Catch ex As Exception
             End Try

@@ -68,7 +68,24 @@ Public Class Form1Tests
         Assert.True(form.SerialPort1.IsOpen)
         Assert.Equal(Color.Lime, form.Bt_SP.BackColor)
 
-        form.Bt_SP.PerformClick()
+        ' A byte comes in while the UI thread is busy, then the port is closed from the UI thread.
+        ' Closing waits for the port's DataReceived handler, so that handler must not wait for the
+        ' UI thread; were it to, the program would freeze and the watchdog ends the run.
+        Dim closed As New ManualResetEvent(False)
+        Dim watchdog As New Thread(
+            Sub()
+                If closed.WaitOne(5000) Then Return
+                Console.Error.WriteLine("通信 froze closing the port while a reply was being received")
+                Environment.Exit(1)
+            End Sub)
+        watchdog.Start()
+        Using board As New IO.FileStream("BOARD", IO.FileMode.Open, IO.FileAccess.Write, IO.FileShare.ReadWrite)
+            board.Write({3}, 0, 1)
+            board.Flush()
+            Thread.Sleep(500)
+            form.Bt_SP.PerformClick()
+        End Using
+        closed.Set()
         Assert.False(form.SerialPort1.IsOpen)
         Assert.Equal(pink, form.Bt_SP.BackColor)
         Assert.Equal("通信停止中", form.Txb_SS.Text)
