@@ -130,10 +130,6 @@ Public Class Form1
         Txb_SS.ForeColor = Color.Red
         Txb_SS.Text = "通信停止中"
 
-        リセット()
-
-        ' リセット above runs before tCN3 is cleared here, so an input that was on in the last frame
-        ' stays latched after stopping.
         For L01 As Byte = 0 To 7 Step 1      ' eBus変数クリア
             CN1(L01) = 0
             CN2(L01) = 0
@@ -141,6 +137,8 @@ Public Class Form1
             tCN2(L01) = 0
             tCN3(L01) = 0
         Next L01
+        ' With tCN3 cleared first, リセット clears every latched input.
+        リセット()
         Bt_oA.BackColor = Color.FromArgb(224, 224, 224)
         Bt_oB.BackColor = Color.FromArgb(224, 224, 224)
     End Sub
