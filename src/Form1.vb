@@ -199,11 +199,9 @@ Public Class Form1
             SerialPort1.Parity = Parity.None
             ' The frame is 2, then the address byte (Asc("a") is 97), then the two output bytes.
             w_buff = {2, adA, tData1, tData2}       ' センダー受け渡しデータ変数にコマンドをセット
-            Dim offset As Integer = 0
-            Dim length As Integer = w_buff.Length()
             ' This is the number of bytes RxData must count before it releases RTS.
             RTS_C(0) = w_buff.Length    ' 送信指定データ数
-            SerialPort1.Write(w_buff, offset, length)
+            SerialPort1.Write(w_buff, 0, w_buff.Length)
 
         Catch ex As Exception
 
