@@ -271,22 +271,11 @@ Public Class Form1
 
 
     Private Sub 処理a()
-        Dim iBuf(2) As Integer
         Dim sBuf(2) As String
 
-        iBuf(0) = Data_b(0)
-        iBuf(1) = Data_b(1)
-        iBuf(2) = Data_b(2)
-
-        ' iBuf is Integer, so the binary text is read back as a decimal number: 12 gives "1100"
-        ' and then 1100. The largest byte, 255, gives 11111111, which still fits.
-        iBuf(0) = Convert.ToString(iBuf(0), 2)
-        iBuf(1) = Convert.ToString(iBuf(1), 2)
-        iBuf(2) = Convert.ToString(iBuf(2), 2)
-
-        sBuf(0) = iBuf(0)
-        sBuf(1) = iBuf(1)
-        sBuf(2) = iBuf(2)
+        sBuf(0) = Convert.ToString(Data_b(0), 2)
+        sBuf(1) = Convert.ToString(Data_b(1), 2)
+        sBuf(2) = Convert.ToString(Data_b(2), 2)
 
         ' Pad to eight digits so Substring(7, 1) is always bit 0. For example, 12 becomes
         ' "00001100", which sets bits 2 and 3.
