@@ -13,7 +13,7 @@ Public Class Form1
     Dim RTS_F As String
     Dim Bt_SS_F As String
     Dim Rxa_F As String
-    Dim RTS_C(1) As Byte    ' (0):Septag値, (1):loop Counter値
+    Dim RTS_C(1) As Byte    ' (0):送信指定データ数, (1):loop Counter値
     Dim TMR2a_F As Byte
     Dim TMR3a_F As Byte
     Dim TMR3a_C As Byte
